@@ -13,14 +13,14 @@ Public Class RegClass
 
         dateStart = Microsoft.Win32.Registry.GetValue(regApppath, "DateStart", "Start Date not found.")
         dateEnd = Microsoft.Win32.Registry.GetValue(regApppath, "DateEnd", "End Date not found.")
-        startCount = Microsoft.Win32.Registry.GetValue(regApppath, "StartCount", "Start Count not found.")
+        startCount = Microsoft.Win32.Registry.GetValue(regApppath, "StartCount", 0)
 
         Console.WriteLine(CStr(startCount) & " / " & dateStart & " / " & dateEnd)
 
-        If dateStart = "Date not found." Or IsNothing(dateStart) Then
-            Microsoft.Win32.Registry.SetValue(regApppath, "DateStart", Now, Microsoft.Win32.RegistryValueKind.String)
-            Microsoft.Win32.Registry.SetValue(regApppath, "DateEnd", Now, Microsoft.Win32.RegistryValueKind.String)
-            Microsoft.Win32.Registry.SetValue(regApppath, "StartCount", 1, Microsoft.Win32.RegistryValueKind.String)
+        If dateStart = "Start Date not found." Or IsNothing(dateStart) Then
+            Microsoft.Win32.Registry.SetValue(regApppath, "DateStart", Now.ToString(), Microsoft.Win32.RegistryValueKind.String)
+            Microsoft.Win32.Registry.SetValue(regApppath, "DateEnd", Now.ToString(), Microsoft.Win32.RegistryValueKind.String)
+            Microsoft.Win32.Registry.SetValue(regApppath, "StartCount", "1", Microsoft.Win32.RegistryValueKind.String)
 
             dateStart = Microsoft.Win32.Registry.GetValue(regApppath, "DateStart", "Start Date not found.")
             dateEnd = Microsoft.Win32.Registry.GetValue(regApppath, "DateEnd", "End Date not found.")
@@ -46,8 +46,8 @@ Public Class RegClass
                 ' writes 1, and checks at 1, 2 and 3 pass, so four starts succeed in all.
                 startCount += 1
                 ' Moving DateEnd forward makes a later clock rollback fail the check above.
-                Microsoft.Win32.Registry.SetValue(regApppath, "DateEnd", Now, Microsoft.Win32.RegistryValueKind.String)
-                Microsoft.Win32.Registry.SetValue(regApppath, "StartCount", startCount, Microsoft.Win32.RegistryValueKind.String)
+                Microsoft.Win32.Registry.SetValue(regApppath, "DateEnd", Now.ToString(), Microsoft.Win32.RegistryValueKind.String)
+                Microsoft.Win32.Registry.SetValue(regApppath, "StartCount", startCount.ToString(), Microsoft.Win32.RegistryValueKind.String)
                 returnBoolean = True
                 Console.WriteLine("OK")
             Else

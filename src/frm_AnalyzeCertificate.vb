@@ -463,7 +463,7 @@ Public Class frm_AnalyzeCertificate
                 Try
                     If certPassword = "<NO PASSWORD>" Then certPassword = String.Empty
 
-                    Dim cert As New X509Certificate2(txtCertFileName.Text, txtCertPassword.Text)
+                    Dim cert As New X509Certificate2(certFilename, certPassword)
 
                     ' Pack the message
                     Dim msg As Byte() = Encoding.Default.GetBytes(certName)
