@@ -18,6 +18,14 @@ Public Class PublicCallTests
         Return output.ToString()
     End Function
 
+    ''' <summary>Adds the certificate to a store that must exist already.</summary>
+    Private Shared Sub AddCertificate(testStore As String, certificate As X509Certificate2)
+        Using store As New X509Store(testStore, StoreLocation.CurrentUser)
+            store.Open(OpenFlags.ReadWrite Or OpenFlags.OpenExistingOnly)
+            store.Add(certificate)
+        End Using
+    End Sub
+
     Private Shared Function CertificateCount(testStore As String) As Integer
         Using store As New X509Store(testStore, StoreLocation.CurrentUser)
             store.Open(OpenFlags.ReadOnly)
@@ -37,10 +45,7 @@ Public Class PublicCallTests
             Dim systemCertificate As New X509Certificate2(File.ReadAllBytes(exported))
             Assert.Contains("CN=" & SystemCA, systemCertificate.Subject)
 
-            Using store As New X509Store(testStore, StoreLocation.CurrentUser)
-                store.Open(OpenFlags.ReadWrite)
-                store.Add(systemCertificate)
-            End Using
+            AddCertificate(testStore, systemCertificate)
             Assert.Contains("Thumbprint: " & systemCertificate.Thumbprint, Printed(Sub() frm_AnalyzeCertificate.EnumCertificates(testStore, StoreLocation.CurrentUser)))
             Assert.False(frm_AnalyzeCertificate.ExportCertificate("no such subject", exported, testStore, StoreLocation.CurrentUser))
 
@@ -49,10 +54,7 @@ Public Class PublicCallTests
             Assert.True(frm_AnalyzeCertificate.DeleteCertificate(SystemCA, systemCertificate.Thumbprint, testStore, StoreLocation.CurrentUser))
             Assert.Equal(0, CertificateCount(testStore))
 
-            Using store As New X509Store(testStore, StoreLocation.CurrentUser)
-                store.Open(OpenFlags.ReadWrite)
-                store.Add(systemCertificate)
-            End Using
+            AddCertificate(testStore, systemCertificate)
             Assert.True(frm_AnalyzeCertificate.DeleteCertificate(SystemCA, testStore, StoreLocation.CurrentUser))
             Assert.Equal(0, CertificateCount(testStore))
         Finally
