@@ -354,13 +354,13 @@ Public Class frm_AnalyzeCertificate
                         Dim nodesList As TreeNode() = treeView1.Nodes.Find(Commonname_Issuer(i), True)
 
                         ' The node goes under the first node, at any depth, whose Name equals this
-                        ' certificate's issuer CN. Name holds an issuer CN, not a subject CN. That
+                        ' certificate's issuer CN. Name holds a node's own subject CN. That
                         ' node must have been added earlier in this loop, so the order of
                         ' certificates in the file shapes the tree.
                         If nodesList.Length > 0 Then
                             Dim newNode As TreeNode
                             newNode = New TreeNode
-                            newNode.Name = Commonname_Issuer(i)
+                            newNode.Name = Commonname(i)
                             newNode.ToolTipText = Thumbprint(i)
                             newNode.Text = Commonname(i)
                             newNode.Tag = Commonname_Issuer_full(i)
@@ -368,7 +368,7 @@ Public Class frm_AnalyzeCertificate
                         ElseIf nodesList.Length = 0 And i = 1 Then
                             nodesList = treeView1.Nodes.Find("Certificate List", True)
                             Dim newNode As New TreeNode
-                            newNode.Name = Commonname_Issuer(i)
+                            newNode.Name = Commonname(i)
                             newNode.ToolTipText = Thumbprint(i)
                             newNode.Text = Commonname(i)
                             newNode.Tag = Commonname_Issuer_full(i)
@@ -739,7 +739,7 @@ Public Class frm_AnalyzeCertificate
                             If nodesList.Length > 0 Then
                                 Dim newNode As TreeNode
                                 newNode = New TreeNode
-                                newNode.Name = Commonname_Issuer(i)
+                                newNode.Name = Commonname(i)
                                 newNode.ToolTipText = Thumbprint(i)
                                 newNode.Text = Commonname(i)
                                 newNode.Tag = Commonname_Issuer_full(i)
@@ -747,7 +747,7 @@ Public Class frm_AnalyzeCertificate
                             ElseIf nodesList.Length = 0 And i = 1 Then
                                 nodesList = treeView1.Nodes.Find("Certificate List", True)
                                 Dim newNode As New TreeNode
-                                newNode.Name = Commonname_Issuer(i)
+                                newNode.Name = Commonname(i)
                                 newNode.ToolTipText = Thumbprint(i)
                                 newNode.Text = Commonname(i)
                                 newNode.Tag = Commonname_Issuer_full(i)

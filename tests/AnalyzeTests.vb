@@ -35,17 +35,17 @@ Public Class AnalyzeTests
     Sub Cer_NotOneCertificate_ShowsOnlyTheReason()
         Using form = ShowMainForm()
             Dim keystore = CopyAs("keystore_blank.p12", ".cer")
-            Dim twoCertificates = CopyAs("chain.pem", ".cer")
+            Dim threeCertificates = CopyAs("chain.pem", ".cer")
             Try
                 Dim dump = Analyze(form, keystore)
                 Assert.Contains("no single certificate (content type Pfx)", dump)
                 Assert.DoesNotContain("Certificate number", dump)
                 Assert.Empty(Find(Of TreeView)(form, "treeView1").Nodes)
 
-                Assert.Contains("holds 2 certificates", Analyze(form, twoCertificates))
+                Assert.Contains("holds 3 certificates", Analyze(form, threeCertificates))
             Finally
                 File.Delete(keystore)
-                File.Delete(twoCertificates)
+                File.Delete(threeCertificates)
             End Try
         End Using
     End Sub
@@ -88,23 +88,34 @@ Public Class AnalyzeTests
     End Sub
 
     <Fact>
-    Sub Pem_ListsEachCertificate_TreeNestsUnderIssuer()
+    Sub Pem_ListsEachCertificate_TreeNestsUnderIssuerAtAnyDepth()
         Using form = ShowMainForm()
             Dim dump = Analyze(form, DataFile("chain.pem"))
-            Assert.Equal(2, Regex.Matches(dump, "#      Keystore certificate: tomcat ").Count)
-            Assert.Equal(2, Regex.Matches(dump, "\nRaw Data Length: ").Count)
-            Assert.True(dump.IndexOf("Subject: CN=valleVo Test CA") < dump.IndexOf("Subject: CN=leaf.example"))
+            Assert.Equal(3, Regex.Matches(dump, "#      Keystore certificate: tomcat ").Count)
+            Assert.Equal(3, Regex.Matches(dump, "\nRaw Data Length: ").Count)
+            Assert.True(dump.IndexOf("Subject: CN=valleVo Test Root CA") < dump.IndexOf("Subject: CN=server.example"))
 
-            Dim caNode = CertificateNodes(form).Nodes.Cast(Of TreeNode)().Single()
-            Assert.Equal("CN=valleVo Test CA", caNode.Text)
-            Assert.Equal("CN=leaf.example", caNode.Nodes.Cast(Of TreeNode)().Single().Text)
+            Dim rootNode = CertificateNodes(form).Nodes.Cast(Of TreeNode)().Single()
+            Assert.Equal("CN=valleVo Test Root CA", rootNode.Text)
+            Dim intermediateNode = rootNode.Nodes.Cast(Of TreeNode)().Single()
+            Assert.Equal("CN=valleVo Test Intermediate CA", intermediateNode.Text)
+            Assert.Equal("CN=server.example", intermediateNode.Nodes.Cast(Of TreeNode)().Single().Text)
 
+            Dim withoutRoot = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pem")
             Dim noCertificate = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pem")
+            Dim chain = File.ReadAllText(DataFile("chain.pem"))
+            File.WriteAllText(withoutRoot, chain.Substring(chain.IndexOf("-----BEGIN", 1)))
             File.WriteAllText(noCertificate, "no certificate here")
             Try
+                Analyze(form, withoutRoot)
+                intermediateNode = CertificateNodes(form).Nodes.Cast(Of TreeNode)().Single()
+                Assert.Equal("CN=valleVo Test Intermediate CA", intermediateNode.Text)
+                Assert.Equal("CN=server.example", intermediateNode.Nodes.Cast(Of TreeNode)().Single().Text)
+
                 Assert.Equal("", Analyze(form, noCertificate))
                 Assert.Empty(CertificateNodes(form).Nodes)
             Finally
+                File.Delete(withoutRoot)
                 File.Delete(noCertificate)
             End Try
         End Using
