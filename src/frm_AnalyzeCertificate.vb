@@ -356,7 +356,8 @@ Public Class frm_AnalyzeCertificate
                         ' The node goes under the first node, at any depth, whose Name equals this
                         ' certificate's issuer CN. Name holds a node's own subject CN. That
                         ' node must have been added earlier in this loop, so the order of
-                        ' certificates in the file shapes the tree.
+                        ' certificates in the file shapes the tree. Without one, the certificate
+                        ' goes under "Certificate List".
                         If nodesList.Length > 0 Then
                             Dim newNode As TreeNode
                             newNode = New TreeNode
@@ -365,7 +366,7 @@ Public Class frm_AnalyzeCertificate
                             newNode.Text = Commonname(i)
                             newNode.Tag = Commonname_Issuer_full(i)
                             nodesList(0).Nodes.Add(newNode)
-                        ElseIf nodesList.Length = 0 And i = 1 Then
+                        ElseIf nodesList.Length = 0 Then
                             nodesList = treeView1.Nodes.Find("Certificate List", True)
                             Dim newNode As New TreeNode
                             newNode.Name = Commonname(i)
@@ -484,8 +485,8 @@ Public Class frm_AnalyzeCertificate
                     Dim msgBase64 As String = Convert.ToBase64String(msgEncoded)
 
                     ' *** Get certificate details from the signer certificate ***
-                    Subject = cmsSigner.Certificate.Subject
-                    Issuer = cmsSigner.Certificate.Issuer
+                    Subject = String.Empty
+                    Issuer = String.Empty
 
                     txtCertResult.Text = String.Empty
                     message(0) = "Subject: " & cmsSigner.Certificate.Subject
@@ -627,6 +628,8 @@ Public Class frm_AnalyzeCertificate
                 Try
                     certCollection.ImportFromPemFile(certFilename)
 
+                    Subject = String.Empty
+                    Issuer = String.Empty
                     txtCertResult.Text = String.Empty
                     For Each certResult In certCollection
                         message(0) = "Subject: " & certResult.Subject
@@ -744,7 +747,7 @@ Public Class frm_AnalyzeCertificate
                                 newNode.Text = Commonname(i)
                                 newNode.Tag = Commonname_Issuer_full(i)
                                 nodesList(0).Nodes.Add(newNode)
-                            ElseIf nodesList.Length = 0 And i = 1 Then
+                            ElseIf nodesList.Length = 0 Then
                                 nodesList = treeView1.Nodes.Find("Certificate List", True)
                                 Dim newNode As New TreeNode
                                 newNode.Name = Commonname(i)
@@ -823,7 +826,7 @@ Public Class frm_AnalyzeCertificate
         If Pointer = 0 Then
             '---*** Suchen, ob ein Knoten schon exisitert
             For iLoop = 0 To treeView1.Nodes.Count - 1
-                If treeView1.Nodes.Item(iLoop).Text = NodesListArray(iLoop) Then
+                If treeView1.Nodes.Item(iLoop).Text = NodesListArray(Pointer) Then
                     TextFound = 1
                     FoundIndex = iLoop
                 End If
@@ -833,10 +836,9 @@ Public Class frm_AnalyzeCertificate
             If TextFound = 1 Then
                 Search_and_Add(treeView1.Nodes.Item(FoundIndex), NodesListArray, Pointer + 1)
             Else
-                treeView1.Nodes.Add(New TreeNode(NodesListArray(Pointer)))
-                ' Continues with the first root node, which on an empty tree is the node just
-                ' added.
-                Search_and_Add(treeView1.Nodes.Item(0), NodesListArray, Pointer + 1)
+                FoundIndex = treeView1.Nodes.Add(New TreeNode(NodesListArray(Pointer)))
+                ' Continues with the root node just added.
+                Search_and_Add(treeView1.Nodes.Item(FoundIndex), NodesListArray, Pointer + 1)
             End If
         Else
             '---*** Für die Unterknoten ist es leichter begrenzt auf die Anzahl der Unterknoten, die der Treeview auch kennt
@@ -1140,7 +1142,7 @@ Public Class frm_AnalyzeCertificate
         IssuerLabel = Replace(IssuerLabel, "STREET=", "Street Address (STREET=): ")
         IssuerLabel = Replace(IssuerLabel, "L=", "Locality (L=): ")
         IssuerLabel = Replace(IssuerLabel, "ST=", "State or Province (ST=): ")
-        IssuerLabel = Replace(IssuerLabel, "C=", "Country (C=): ")
+        IssuerLabel = RegularExpressions.Regex.Replace(IssuerLabel, "(?<!D)C=", "Country (C=): ")
         IssuerLabel = Replace(IssuerLabel, "UID=", "User ID (UID=): ")
         IssuerLabel = Replace(IssuerLabel, "E=", "E-mail (E=): ")
         Return IssuerLabel
@@ -1539,7 +1541,9 @@ Public Class frm_AnalyzeCertificate
         Dim msg As String = "tomcat"
 
         Try
-            Dim certificate As New X509Certificate2(txtCertFileName.Text, txtCertPassword.Text)
+            Dim certPassword As String = txtCertPassword.Text
+            If certPassword = "<NO PASSWORD>" Then certPassword = String.Empty
+            Dim certificate As New X509Certificate2(txtCertFileName.Text, certPassword)
 
             Dim originalContent As Byte() = Encoding.Default.GetBytes(msg)
 

@@ -56,7 +56,7 @@ Module helper
             [end] = [end] + len
         End If
 
-        If (len = 0) OrElse (start > len - 1) OrElse ([end] < start) Then
+        If (len = 0) OrElse (start > len - 1) OrElse ([end] < start) OrElse ([end] < 0) Then
             Return String.Empty
         End If
 

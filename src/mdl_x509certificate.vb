@@ -45,11 +45,11 @@ Friend Module mdl_X509certificate
         ARlicInfo = ""
 
         If InStr(MailTo_Body, sString) > 0 Then
-            ' Skips the key and one separator character, then takes the text up to the next CRLF,
-            ' so a CRLF must follow the value. With "Server: db one" and key "Server" this gives
-            ' "db one", which is then quoted.
+            ' Skips the key and one separator character, then takes the text up to the next CRLF
+            ' or the end. With "Server: db one" and key "Server" this gives "db one", which is
+            ' then quoted.
             sTemp = Mid(MailTo_Body, InStr(MailTo_Body, sString) + Len(sString) + 1).Trim
-            ARlicInfo = Left(sTemp, InStr(sTemp, vbCrLf) - 1).Trim
+            ARlicInfo = Left(sTemp, InStr(sTemp & vbCrLf, vbCrLf) - 1).Trim
         End If
 
         'If plusquotes, don't forget to add quotes around the mailTo parameters when database name contains spaces
@@ -350,13 +350,13 @@ L0:
         Dim fno As Boolean = False
         Dim s As Long
 
-        On Error GoTo L1
-
         If FileNameTmp.Length > 0 Then
 
             fn = FreeFile()
 
             FileOpen(fn, FileNameTmp, OpenMode.Input)
+
+            On Error GoTo L1
 
             Do While EOF(fn) = False
                 s = -1
@@ -365,7 +365,7 @@ L0:
                 ' The last character of LinkNameCustom is dropped before it is compared with the
                 ' value from column 18.
                 If ZeileTmp = Left(LinkNameCustom, Len(LinkNameCustom) - 1) Then
-                    Do While ZeileTmp <> "end"
+                    Do While ZeileTmp <> "end" And EOF(fn) = False
                         s = -1
                         ZeileTmp = LineInputString(fn, s, pgb)
 
@@ -403,10 +403,10 @@ L0:
 
         Exit Sub
 L1:
-        ' Error 7 appends the pending results and retries the failing statement. Any other error
-        ' continues with the next statement.
+        ' Error 7 appends the pending results to the result file and retries the failing
+        ' statement. Any other error while reading continues with the next statement.
         If Err.Number = 7 Then
-            WriteToFile(1, FileNameTmp, ListResultSum & ListResult)
+            WriteToFile(1, FileNameTmp4, ListResultSum & ListResult)
             Resume
         ElseIf Err.Number > 0 Then
             Resume Next
@@ -809,9 +809,9 @@ L1:
             ' read from that folder.
             Dir = "Java" & System.IO.Path.DirectorySeparatorChar & javaFileVersion & System.IO.Path.DirectorySeparatorChar & "bin" & System.IO.Path.DirectorySeparatorChar
 
-            ' If syswow64 is present, "Program Files" is searched; otherwise "Program Files
+            ' If syswow64 is missing, "Program Files" is searched; otherwise "Program Files
             ' (x86)".
-            If System.IO.Directory.Exists(System.IO.Path.DirectorySeparatorChar & System.IO.Path.DirectorySeparatorChar & strComputer & System.IO.Path.DirectorySeparatorChar & "c$" & System.IO.Path.DirectorySeparatorChar & "windows" & System.IO.Path.DirectorySeparatorChar & "syswow64") = True Then
+            If System.IO.Directory.Exists(System.IO.Path.DirectorySeparatorChar & System.IO.Path.DirectorySeparatorChar & strComputer & System.IO.Path.DirectorySeparatorChar & "c$" & System.IO.Path.DirectorySeparatorChar & "windows" & System.IO.Path.DirectorySeparatorChar & "syswow64") = False Then
                 Path = System.IO.Path.DirectorySeparatorChar & System.IO.Path.DirectorySeparatorChar & strComputer & System.IO.Path.DirectorySeparatorChar & "c$" & System.IO.Path.DirectorySeparatorChar & "Program Files" & System.IO.Path.DirectorySeparatorChar & Dir & javaFileName & ""
             Else
                 Path = System.IO.Path.DirectorySeparatorChar & System.IO.Path.DirectorySeparatorChar & strComputer & System.IO.Path.DirectorySeparatorChar & "c$" & System.IO.Path.DirectorySeparatorChar & "Program Files (x86)" & System.IO.Path.DirectorySeparatorChar & Dir & javaFileName & ""
@@ -823,6 +823,7 @@ L1:
 
             javaFileName = objFile.name
             javaFileModified = objFile.DateLastModified
+            GetJavaVersion = True
         Catch ex As Exception
             javaFileVersion = "Unknown version"
             javaFileName = "No Java version: " & javaFileVersion

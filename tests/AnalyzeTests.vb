@@ -102,20 +102,30 @@ Public Class AnalyzeTests
             Assert.Equal("CN=server.example", intermediateNode.Nodes.Cast(Of TreeNode)().Single().Text)
 
             Dim withoutRoot = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pem")
+            Dim leafFirst = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pem")
             Dim noCertificate = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pem")
             Dim chain = File.ReadAllText(DataFile("chain.pem"))
             File.WriteAllText(withoutRoot, chain.Substring(chain.IndexOf("-----BEGIN", 1)))
+            File.WriteAllText(leafFirst, String.Concat(Regex.Matches(chain, "-----BEGIN CERTIFICATE-----[^-]+-----END CERTIFICATE-----\n").Cast(Of Match)().Select(Function(m) m.Value).Reverse()))
             File.WriteAllText(noCertificate, "no certificate here")
             Try
                 Analyze(form, withoutRoot)
                 intermediateNode = CertificateNodes(form).Nodes.Cast(Of TreeNode)().Single()
                 Assert.Equal("CN=valleVo Test Intermediate CA", intermediateNode.Text)
                 Assert.Equal("CN=server.example", intermediateNode.Nodes.Cast(Of TreeNode)().Single().Text)
+                ' The Subject view holds only this file's certificates.
+                Find(Of RadioButton)(form, "rdoCertDetailsSubject").Checked = True
+                Assert.DoesNotContain("valleVo Test Root CA", Find(Of TextBox)(form, "txtCertResult2").Text)
+
+                ' Issuers that come later in the file: each certificate still gets a node.
+                Analyze(form, leafFirst)
+                Assert.Equal(3, CertificateNodes(form).Nodes.Count)
 
                 Assert.Equal("", Analyze(form, noCertificate))
                 Assert.Empty(CertificateNodes(form).Nodes)
             Finally
                 File.Delete(withoutRoot)
+                File.Delete(leafFirst)
                 File.Delete(noCertificate)
             End Try
         End Using
