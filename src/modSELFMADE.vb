@@ -1,6 +1,6 @@
 Imports System
 Imports System.Windows.Forms
-Module ModmodSELFMADEule1
+Module modSELFMADE
 
     Public Sub SetHourglass(ByVal fShowHourGlass As Boolean)
 
