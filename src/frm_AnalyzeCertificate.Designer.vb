@@ -34,7 +34,7 @@ Partial Class frm_AnalyzeCertificate
         txtCertResult2 = New TextBox()
         rdoCertDetailsAll = New RadioButton()
         rdoCertDetailsSubject = New RadioButton()
-        RadioBrdoCertDetailsIssuer = New RadioButton()
+        rdoCertDetailsIssuer = New RadioButton()
         txtCertPassword = New TextBox()
         rdoSubject = New RadioButton()
         rdoIssuer = New RadioButton()
@@ -214,18 +214,18 @@ Partial Class frm_AnalyzeCertificate
         ToolTip1.SetToolTip(rdoCertDetailsSubject, "Display the Subject only")
         rdoCertDetailsSubject.UseVisualStyleBackColor = True
         ' 
-        ' RadioBrdoCertDetailsIssuer
+        ' rdoCertDetailsIssuer
         ' 
-        RadioBrdoCertDetailsIssuer.AutoSize = True
-        RadioBrdoCertDetailsIssuer.Location = New Point(154, 18)
-        RadioBrdoCertDetailsIssuer.Margin = New Padding(4, 3, 4, 3)
-        RadioBrdoCertDetailsIssuer.Name = "RadioBrdoCertDetailsIssuer"
-        RadioBrdoCertDetailsIssuer.Size = New Size(55, 19)
-        RadioBrdoCertDetailsIssuer.TabIndex = 269
-        RadioBrdoCertDetailsIssuer.TabStop = True
-        RadioBrdoCertDetailsIssuer.Text = "Issuer"
-        ToolTip1.SetToolTip(RadioBrdoCertDetailsIssuer, "Display the Issuer only")
-        RadioBrdoCertDetailsIssuer.UseVisualStyleBackColor = True
+        rdoCertDetailsIssuer.AutoSize = True
+        rdoCertDetailsIssuer.Location = New Point(154, 18)
+        rdoCertDetailsIssuer.Margin = New Padding(4, 3, 4, 3)
+        rdoCertDetailsIssuer.Name = "rdoCertDetailsIssuer"
+        rdoCertDetailsIssuer.Size = New Size(55, 19)
+        rdoCertDetailsIssuer.TabIndex = 269
+        rdoCertDetailsIssuer.TabStop = True
+        rdoCertDetailsIssuer.Text = "Issuer"
+        ToolTip1.SetToolTip(rdoCertDetailsIssuer, "Display the Issuer only")
+        rdoCertDetailsIssuer.UseVisualStyleBackColor = True
         ' 
         ' txtCertPassword
         ' 
@@ -296,7 +296,7 @@ Partial Class frm_AnalyzeCertificate
         ' GroupBox1
         ' 
         GroupBox1.Controls.Add(rdoCertDetailsAll)
-        GroupBox1.Controls.Add(RadioBrdoCertDetailsIssuer)
+        GroupBox1.Controls.Add(rdoCertDetailsIssuer)
         GroupBox1.Controls.Add(rdoCertDetailsSubject)
         GroupBox1.Location = New Point(5, 7)
         GroupBox1.Margin = New Padding(4, 3, 4, 3)
@@ -870,7 +870,7 @@ Partial Class frm_AnalyzeCertificate
     Friend WithEvents txtCertResult2 As TextBox
     Friend WithEvents rdoCertDetailsAll As RadioButton
     Friend WithEvents rdoCertDetailsSubject As RadioButton
-    Friend WithEvents RadioBrdoCertDetailsIssuer As RadioButton
+    Friend WithEvents rdoCertDetailsIssuer As RadioButton
     Friend WithEvents GroupBox1 As GroupBox
     Friend WithEvents Button2 As Button
     Friend WithEvents Button3 As Button

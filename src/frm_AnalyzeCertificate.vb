@@ -1124,7 +1124,7 @@ Public Class frm_AnalyzeCertificate
         txtCertResult2.Visible = True
     End Sub
 
-    Private Sub RadioBrdoCertDetailsIssuer_CheckedChanged(sender As Object, e As EventArgs) Handles RadioBrdoCertDetailsIssuer.CheckedChanged
+    Private Sub rdoCertDetailsIssuer_CheckedChanged(sender As Object, e As EventArgs) Handles rdoCertDetailsIssuer.CheckedChanged
         ' Checked to show only the IssuerDetails
         txtCertResult2.Text = Issuer
         txtCertResult2.Visible = True

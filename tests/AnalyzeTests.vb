@@ -148,7 +148,7 @@ Public Class AnalyzeTests
             Find(Of RadioButton)(form, "rdoCertDetailsSubject").Checked = True
             Assert.True(view.Visible)
             Assert.Contains("Common Name (CN=): leaf.example", view.Text)
-            Find(Of RadioButton)(form, "RadioBrdoCertDetailsIssuer").Checked = True
+            Find(Of RadioButton)(form, "rdoCertDetailsIssuer").Checked = True
             Assert.Contains("Common Name (CN=): valleVo Test CA", view.Text)
             Assert.DoesNotContain("leaf.example", view.Text)
             Find(Of RadioButton)(form, "rdoCertDetailsAll").Checked = True
