@@ -75,10 +75,9 @@ Public Class frm_AnalyzeCertificate
             ' arrays with ReDim Preserve and use indices 1 to indx, so index 0 stays unused there.
             Dim Commonname(0) As String
             Dim Commonname_Issuer(0) As String
+            Dim Commonname_full(0) As String
+            ' The issuer DN from its "CN=" element onward becomes the tree node's tooltip.
             Dim Commonname_Issuer_full(0) As String
-            ' Despite its name, this holds the issuer DN from its "CN=" element onward and becomes
-            ' the tree node's tooltip.
-            Dim Thumbprint(0) As String
 
             Dim certResult As X509Certificate2
             Dim Subject_all As String = String.Empty
@@ -142,16 +141,16 @@ Public Class frm_AnalyzeCertificate
                     CertificateComplete = String.Empty
                     ' Splits the DN at every comma, one element per line. Example: "CN=Leaf,
                     ' O=Org, C=DE" gives "CN=Leaf", "O=Org" and "C=DE". Commonname(0) becomes
-                    ' "CN=Leaf" with its prefix kept, and Commonname_Issuer_full(0) gets the DN
-                    ' from "CN=" onward. A CN is only recognised at the start of an element, and
+                    ' "CN=Leaf" with its prefix kept, and Commonname_full(0) gets the DN from
+                    ' "CN=" onward. A CN is only recognised at the start of an element, and
                     ' the last CN wins. Without any CN, both stay Nothing.
                     Do Until Len(Subject_all) = 0
                         If InStr(Subject_all, ",") > 0 And Microsoft.VisualBasic.Left(Subject_all, 3) = "CN=" Then
                             Commonname(0) = Microsoft.VisualBasic.Left(Subject_all, InStr(Subject_all, ",") - 1)
-                            Commonname_Issuer_full(0) = Subject_all
+                            Commonname_full(0) = Subject_all
                         ElseIf Microsoft.VisualBasic.Left(Subject_all, 3) = "CN=" Then
                             Commonname(0) = Subject_all
-                            Commonname_Issuer_full(0) = Subject_all
+                            Commonname_full(0) = Subject_all
                         End If
 
                         If InStr(Subject_all, ",") > 0 Then
@@ -169,10 +168,10 @@ Public Class frm_AnalyzeCertificate
                     Do Until Len(Issuer_all) = 0
                         If InStr(Issuer_all, ",") > 0 And Microsoft.VisualBasic.Left(Issuer_all, 3) = "CN=" Then
                             Commonname_Issuer(0) = Microsoft.VisualBasic.Left(Issuer_all, InStr(Issuer_all, ",") - 1)
-                            Thumbprint(0) = Issuer_all
+                            Commonname_Issuer_full(0) = Issuer_all
                         ElseIf Microsoft.VisualBasic.Left(Issuer_all, 3) = "CN=" Then
                             Commonname_Issuer(0) = Issuer_all
-                            Thumbprint(0) = Issuer_all
+                            Commonname_Issuer_full(0) = Issuer_all
                         End If
 
                         If InStr(Issuer_all, ",") > 0 Then
@@ -259,7 +258,7 @@ Public Class frm_AnalyzeCertificate
 
                     ' All four arrays grow together so that index indx is valid in each. ReDim
                     ' Preserve keeps the entries of earlier certificates.
-                    ReDim Preserve Commonname(indx), Commonname_Issuer(indx), Commonname_Issuer_full(indx), Thumbprint(indx) ' enlarge because of single change in array
+                    ReDim Preserve Commonname(indx), Commonname_Issuer(indx), Commonname_full(indx), Commonname_Issuer_full(indx) ' enlarge because of single change in array
                     txtCertResult.Text = txtCertResult.Text & errorMessage
 
                     'Following lines explains, what the certificate is able to do.
@@ -272,10 +271,10 @@ Public Class frm_AnalyzeCertificate
                     Do Until Len(Subject_all) = 0
                         If InStr(Subject_all, ",") > 0 And Microsoft.VisualBasic.Left(Subject_all, 3) = "CN=" Then
                             Commonname(indx) = Microsoft.VisualBasic.Left(Subject_all, InStr(Subject_all, ",") - 1)
-                            Commonname_Issuer_full(indx) = Subject_all
+                            Commonname_full(indx) = Subject_all
                         ElseIf Microsoft.VisualBasic.Left(Subject_all, 3) = "CN=" Then
                             Commonname(indx) = Subject_all
-                            Commonname_Issuer_full(indx) = Subject_all
+                            Commonname_full(indx) = Subject_all
                         End If
 
                         ' Unlike the CER and PFX branches, the last element also gets a line
@@ -295,10 +294,10 @@ Public Class frm_AnalyzeCertificate
                     Do Until Len(Issuer_all) = 0
                         If InStr(Issuer_all, ",") > 0 And Microsoft.VisualBasic.Left(Issuer_all, 3) = "CN=" Then
                             Commonname_Issuer(indx) = Microsoft.VisualBasic.Left(Issuer_all, InStr(Issuer_all, ",") - 1)
-                            Thumbprint(indx) = Issuer_all
+                            Commonname_Issuer_full(indx) = Issuer_all
                         ElseIf Microsoft.VisualBasic.Left(Issuer_all, 3) = "CN=" Then
                             Commonname_Issuer(indx) = Issuer_all
-                            Thumbprint(indx) = Issuer_all
+                            Commonname_Issuer_full(indx) = Issuer_all
                         End If
 
                         If InStr(Issuer_all, ",") > 0 Then
@@ -340,9 +339,9 @@ Public Class frm_AnalyzeCertificate
                             Dim newNode As TreeNode
                             newNode = New TreeNode
                             newNode.Name = Commonname_Issuer(i)
-                            newNode.ToolTipText = Thumbprint(i)
+                            newNode.ToolTipText = Commonname_Issuer_full(i)
                             newNode.Text = Commonname(i)
-                            newNode.Tag = Commonname_Issuer_full(i)
+                            newNode.Tag = Commonname_full(i)
                             nodesList(0).Nodes.Add(newNode)
                         Else
                             ' Not found => skip node
@@ -362,17 +361,17 @@ Public Class frm_AnalyzeCertificate
                             Dim newNode As TreeNode
                             newNode = New TreeNode
                             newNode.Name = Commonname(i)
-                            newNode.ToolTipText = Thumbprint(i)
+                            newNode.ToolTipText = Commonname_Issuer_full(i)
                             newNode.Text = Commonname(i)
-                            newNode.Tag = Commonname_Issuer_full(i)
+                            newNode.Tag = Commonname_full(i)
                             nodesList(0).Nodes.Add(newNode)
                         ElseIf nodesList.Length = 0 Then
                             nodesList = treeView1.Nodes.Find("Certificate List", True)
                             Dim newNode As New TreeNode
                             newNode.Name = Commonname(i)
-                            newNode.ToolTipText = Thumbprint(i)
+                            newNode.ToolTipText = Commonname_Issuer_full(i)
                             newNode.Text = Commonname(i)
-                            newNode.Tag = Commonname_Issuer_full(i)
+                            newNode.Tag = Commonname_full(i)
                             nodesList(0).Nodes.Add(newNode)
                         End If
                     End If
@@ -399,10 +398,10 @@ Public Class frm_AnalyzeCertificate
                 Do Until Len(Subject_all) = 0
                     If InStr(Subject_all, ",") > 0 And Microsoft.VisualBasic.Left(Subject_all, 3) = "CN=" Then
                         Commonname(0) = Microsoft.VisualBasic.Left(Subject_all, InStr(Subject_all, ",") - 1)
-                        Commonname_Issuer_full(0) = Subject_all
+                        Commonname_full(0) = Subject_all
                     ElseIf Microsoft.VisualBasic.Left(Subject_all, 3) = "CN=" Then
                         Commonname(0) = Subject_all
-                        Commonname_Issuer_full(0) = Subject_all
+                        Commonname_full(0) = Subject_all
                     End If
 
                     If InStr(Subject_all, ",") > 0 Then
@@ -420,10 +419,10 @@ Public Class frm_AnalyzeCertificate
                 Do Until Len(Issuer_all) = 0
                     If InStr(Issuer_all, ",") > 0 And Microsoft.VisualBasic.Left(Issuer_all, 3) = "CN=" Then
                         Commonname_Issuer(0) = Microsoft.VisualBasic.Left(Issuer_all, InStr(Issuer_all, ",") - 1)
-                        Thumbprint(0) = Issuer_all
+                        Commonname_Issuer_full(0) = Issuer_all
                     ElseIf Microsoft.VisualBasic.Left(Issuer_all, 3) = "CN=" Then
                         Commonname_Issuer(0) = Issuer_all
-                        Thumbprint(0) = Issuer_all
+                        Commonname_Issuer_full(0) = Issuer_all
                     End If
 
                     If InStr(Issuer_all, ",") > 0 Then
@@ -509,7 +508,7 @@ Public Class frm_AnalyzeCertificate
                     errorMessage += "#      Keystore certificate: " & certName & "                        #" & vbNewLine
                     errorMessage += "######################################################################" & vbNewLine
 
-                    ReDim Preserve Commonname(indx), Commonname_Issuer(indx), Commonname_Issuer_full(indx), Thumbprint(indx) ' enlarge because of single change in array
+                    ReDim Preserve Commonname(indx), Commonname_Issuer(indx), Commonname_full(indx), Commonname_Issuer_full(indx) ' enlarge because of single change in array
                     txtCertResult.Text = txtCertResult.Text & errorMessage
 
                     ' The lines below explain what the certificate is able to do.
@@ -522,10 +521,10 @@ Public Class frm_AnalyzeCertificate
                     Do Until Len(Subject_all) = 0
                         If InStr(Subject_all, ",") > 0 And Microsoft.VisualBasic.Left(Subject_all, 3) = "CN=" Then
                             Commonname(indx) = Microsoft.VisualBasic.Left(Subject_all, InStr(Subject_all, ",") - 1)
-                            Commonname_Issuer_full(indx) = Subject_all
+                            Commonname_full(indx) = Subject_all
                         ElseIf Microsoft.VisualBasic.Left(Subject_all, 3) = "CN=" Then
                             Commonname(indx) = Subject_all
-                            Commonname_Issuer_full(indx) = Subject_all
+                            Commonname_full(indx) = Subject_all
                         End If
 
                         If InStr(Subject_all, ",") > 0 Then
@@ -543,10 +542,10 @@ Public Class frm_AnalyzeCertificate
                     Do Until Len(Issuer_all) = 0
                         If InStr(Issuer_all, ",") > 0 And Microsoft.VisualBasic.Left(Issuer_all, 3) = "CN=" Then
                             Commonname_Issuer(indx) = Microsoft.VisualBasic.Left(Issuer_all, InStr(Issuer_all, ",") - 1)
-                            Thumbprint(indx) = Issuer_all
+                            Commonname_Issuer_full(indx) = Issuer_all
                         ElseIf Microsoft.VisualBasic.Left(Issuer_all, 3) = "CN=" Then
                             Commonname_Issuer(indx) = Issuer_all
-                            Thumbprint(indx) = Issuer_all
+                            Commonname_Issuer_full(indx) = Issuer_all
                         End If
 
                         If InStr(Issuer_all, ",") > 0 Then
@@ -579,9 +578,9 @@ Public Class frm_AnalyzeCertificate
                                 Dim newNode As TreeNode
                                 newNode = New TreeNode
                                 newNode.Name = Commonname_Issuer(j)
-                                newNode.ToolTipText = Thumbprint(j)
+                                newNode.ToolTipText = Commonname_Issuer_full(j)
                                 newNode.Text = Commonname(j)
-                                newNode.Tag = Commonname_Issuer_full(j)
+                                newNode.Tag = Commonname_full(j)
                                 nodesList(0).Nodes.Add(newNode)
                             Else
                                 ' not found => skip node
@@ -596,17 +595,17 @@ Public Class frm_AnalyzeCertificate
                                 Dim newNode As TreeNode
                                 newNode = New TreeNode
                                 newNode.Name = Commonname_Issuer(j)
-                                newNode.ToolTipText = Thumbprint(j)
+                                newNode.ToolTipText = Commonname_Issuer_full(j)
                                 newNode.Text = Commonname(j)
-                                newNode.Tag = Commonname_Issuer_full(j)
+                                newNode.Tag = Commonname_full(j)
                                 nodesList(0).Nodes.Add(newNode)
                             ElseIf nodesList.Length = 0 And j = 1 Then
                                 nodesList = treeView1.Nodes.Find("Certificate List", True)
                                 Dim newNode As New TreeNode
                                 newNode.Name = Commonname_Issuer(j)
-                                newNode.ToolTipText = Thumbprint(j)
+                                newNode.ToolTipText = Commonname_Issuer_full(j)
                                 newNode.Text = Commonname(j)
-                                newNode.Tag = Commonname_Issuer_full(j)
+                                newNode.Tag = Commonname_full(j)
                                 nodesList(0).Nodes.Add(newNode)
                             End If
                         End If
@@ -652,7 +651,7 @@ Public Class frm_AnalyzeCertificate
                         errorMessage += "#      Keystore certificate: " & certName & "                        #" & vbNewLine
                         errorMessage += "######################################################################" & vbNewLine
 
-                        ReDim Preserve Commonname(indx), Commonname_Issuer(indx), Commonname_Issuer_full(indx), Thumbprint(indx)
+                        ReDim Preserve Commonname(indx), Commonname_Issuer(indx), Commonname_full(indx), Commonname_Issuer_full(indx)
                         txtCertResult.Text = txtCertResult.Text & errorMessage
 
                         ' Following lines explains, what the certificate is able to do.
@@ -666,10 +665,10 @@ Public Class frm_AnalyzeCertificate
                         Do Until Len(Subject_all) = 0
                             If InStr(Subject_all, ",") > 0 And Microsoft.VisualBasic.Left(Subject_all, 3) = "CN=" Then
                                 Commonname(indx) = Microsoft.VisualBasic.Left(Subject_all, InStr(Subject_all, ",") - 1)
-                                Commonname_Issuer_full(indx) = Subject_all
+                                Commonname_full(indx) = Subject_all
                             ElseIf Microsoft.VisualBasic.Left(Subject_all, 3) = "CN=" Then
                                 Commonname(indx) = Subject_all
-                                Commonname_Issuer_full(indx) = Subject_all
+                                Commonname_full(indx) = Subject_all
                             End If
 
                             If InStr(Subject_all, ",") > 0 Then
@@ -688,10 +687,10 @@ Public Class frm_AnalyzeCertificate
                         Do Until Len(Issuer_all) = 0
                             If InStr(Issuer_all, ",") > 0 And Microsoft.VisualBasic.Left(Issuer_all, 3) = "CN=" Then
                                 Commonname_Issuer(indx) = Microsoft.VisualBasic.Left(Issuer_all, InStr(Issuer_all, ",") - 1)
-                                Thumbprint(indx) = Issuer_all
+                                Commonname_Issuer_full(indx) = Issuer_all
                             ElseIf Microsoft.VisualBasic.Left(Issuer_all, 3) = "CN=" Then
                                 Commonname_Issuer(indx) = Issuer_all
-                                Thumbprint(indx) = Issuer_all
+                                Commonname_Issuer_full(indx) = Issuer_all
                             End If
 
                             If InStr(Issuer_all, ",") > 0 Then
@@ -726,9 +725,9 @@ Public Class frm_AnalyzeCertificate
                                 Dim newNode As TreeNode
                                 newNode = New TreeNode
                                 newNode.Name = Commonname_Issuer(i)
-                                newNode.ToolTipText = Thumbprint(i)
+                                newNode.ToolTipText = Commonname_Issuer_full(i)
                                 newNode.Text = Commonname(i)
-                                newNode.Tag = Commonname_Issuer_full(i)
+                                newNode.Tag = Commonname_full(i)
                                 nodesList(0).Nodes.Add(newNode)
                             Else
                                 ' not found => skip node
@@ -743,17 +742,17 @@ Public Class frm_AnalyzeCertificate
                                 Dim newNode As TreeNode
                                 newNode = New TreeNode
                                 newNode.Name = Commonname(i)
-                                newNode.ToolTipText = Thumbprint(i)
+                                newNode.ToolTipText = Commonname_Issuer_full(i)
                                 newNode.Text = Commonname(i)
-                                newNode.Tag = Commonname_Issuer_full(i)
+                                newNode.Tag = Commonname_full(i)
                                 nodesList(0).Nodes.Add(newNode)
                             ElseIf nodesList.Length = 0 Then
                                 nodesList = treeView1.Nodes.Find("Certificate List", True)
                                 Dim newNode As New TreeNode
                                 newNode.Name = Commonname(i)
-                                newNode.ToolTipText = Thumbprint(i)
+                                newNode.ToolTipText = Commonname_Issuer_full(i)
                                 newNode.Text = Commonname(i)
-                                newNode.Tag = Commonname_Issuer_full(i)
+                                newNode.Tag = Commonname_full(i)
                                 nodesList(0).Nodes.Add(newNode)
                             End If
                         End If
