@@ -184,8 +184,7 @@ Public Class frm_AnalyzeCertificate
                     Loop
                     Issuer = errorMessage & ReplaceIssuerLabel(CertificateComplete)
 
-                    Dim foundNodes As TreeNode
-                    foundNodes = treeView1.Nodes.Add("Certificate List", "Certificate List")
+                    treeView1.Nodes.Add("Certificate List", "Certificate List")
                     ' Find matches the node key (Name), not Text, and searches all levels. The
                     ' root was added with key and text both "Certificate List".
                     Dim nodesList() As TreeNode = Me.treeView1.Nodes.Find("Certificate List", True)
@@ -316,10 +315,9 @@ Public Class frm_AnalyzeCertificate
                 Next certResult
 
                 'set the new node into the tree as a 'Certificate List'
-                Dim foundNodes As TreeNode
                 ' The tree is built only after every certificate has been read, in collection
                 ' order.
-                foundNodes = treeView1.Nodes.Add("Certificate List", "Certificate List")
+                treeView1.Nodes.Add("Certificate List", "Certificate List")
 
                 ' one sub folder for each certificate
                 For i As Int16 = 1 To indx
@@ -435,8 +433,7 @@ Public Class frm_AnalyzeCertificate
                 Loop
                 Issuer = errorMessage & ReplaceIssuerLabel(CertificateComplete)
 
-                Dim foundNodes As TreeNode
-                foundNodes = treeView1.Nodes.Add("Certificate List", "Certificate List")
+                treeView1.Nodes.Add("Certificate List", "Certificate List")
                 Dim nodesList() As TreeNode = Me.treeView1.Nodes.Find("Certificate List", True)
                 If nodesList.Length > 0 Then
                     'To each certificate will an own Branch set into the treeview.
@@ -562,8 +559,7 @@ Public Class frm_AnalyzeCertificate
                     txtCertResult.Text = txtCertResult.Text & vbNewLine
 
                     'set the new node into the tree as a 'Certificate List'
-                    Dim foundNodes As TreeNode
-                    foundNodes = treeView1.Nodes.Add("Certificate List", "Certificate List")
+                    treeView1.Nodes.Add("Certificate List", "Certificate List")
 
                     ' one sub folder for each certificate
                     For j As Int16 = 1 To indx
@@ -709,8 +705,7 @@ Public Class frm_AnalyzeCertificate
                     Next certResult
 
                     'set the new node into the tree as a 'Certificate List'
-                    Dim foundNodes As TreeNode
-                    foundNodes = treeView1.Nodes.Add("Certificate List", "Certificate List")
+                    treeView1.Nodes.Add("Certificate List", "Certificate List")
 
                     ' one sub folder for each certificate
                     For i As Int16 = 1 To indx
@@ -1218,20 +1213,20 @@ Public Class frm_AnalyzeCertificate
 
         ' Every StoreName is tried in every StoreLocation. OpenExistingOnly makes a missing store
         ' throw CryptographicException, which is printed as "No".
-        Dim locations As StoreLocation() = CType([System].Enum.GetValues(GetType(StoreLocation)), StoreLocation())
+        Dim locations As StoreLocation() = CType(System.Enum.GetValues(GetType(StoreLocation)), StoreLocation())
         Dim location As StoreLocation
 
         For Each location In locations
-            Dim names As StoreName() = CType([System].Enum.GetValues(GetType(StoreName)), StoreName())
+            Dim names As StoreName() = CType(System.Enum.GetValues(GetType(StoreName)), StoreName())
             Dim name As StoreName
 
             For Each name In names
-                Dim [store] = New X509Store(name, location)
+                Dim store = New X509Store(name, location)
                 Try
-                    [store].Open(OpenFlags.OpenExistingOnly)
-                    Console.WriteLine("Yes    {0,4}  {1}, {2}", [store].Certificates.Count, [store].Name, [store].Location)
-                Catch generatedExceptionName As CryptographicException
-                    Console.WriteLine("No     {0}, {1}", [store].Name, [store].Location)
+                    store.Open(OpenFlags.OpenExistingOnly)
+                    Console.WriteLine("Yes    {0,4}  {1}, {2}", store.Certificates.Count, store.Name, store.Location)
+                Catch ex As CryptographicException
+                    Console.WriteLine("No     {0}, {1}", store.Name, store.Location)
                 End Try
             Next
             Console.WriteLine()
@@ -1247,13 +1242,11 @@ Public Class frm_AnalyzeCertificate
         ' An empty password is passed, whatever the password box holds.
         certificateCollection.Import(certFileName, certPassword, X509KeyStorageFlags.PersistKeySet)
 
-        Dim certificate As X509Certificate2
-        For Each certificateVar As X509Certificate2 In certificateCollection
-            certificate = certificateVar
+        For Each certificate As X509Certificate2 In certificateCollection
             ' For each certificate in the collection, print out the Subject Name and Certificate Issuer. 
             Console.WriteLine("Subject is: '{0}'", certificate.Subject)
             Console.WriteLine("Issuer is:  '{0}'", certificate.Issuer)
-        Next certificateVar
+        Next certificate
     End Sub
 
     Private Sub txtCertPassword_Enter(sender As Object, e As EventArgs) Handles txtCertPassword.Enter
@@ -1313,7 +1306,7 @@ Public Class frm_AnalyzeCertificate
     ''' Non-matches get the tree's back colour, which removes the yellow marking set by
     ''' FindRecursive.
     ''' </summary>
-    Private Sub FindInTreeView(tncoll As TreeNodeCollection, strNode As [String])
+    Private Sub FindInTreeView(tncoll As TreeNodeCollection, strNode As String)
         ' Note: tncoll = treeview1.Nodes or tnParent.Nodes  
         Dim tn As TreeNode
         For Each tn In tncoll
@@ -1385,11 +1378,11 @@ Public Class frm_AnalyzeCertificate
                 ' and the fields keep "n/a".
                 If treeView1.SelectedNode.Text <> "Certificate List" Then ' Selection must be no construction element
                     txtSubject.Text = treeView1.SelectedNode.Tag.ToString
-                    txtIssuer.Text = treeView1.SelectedNode.ToolTipText.ToString
+                    txtIssuer.Text = treeView1.SelectedNode.ToolTipText
                     ' A selected root node with any other text has no Parent. The resulting
                     ' exception goes to the empty Catch below.
-                    txtParentName.Text = treeView1.SelectedNode.Parent.Text.ToString 'Parent
-                    txtCN.Text = treeView1.SelectedNode.Text.ToString
+                    txtParentName.Text = treeView1.SelectedNode.Parent.Text 'Parent
+                    txtCN.Text = treeView1.SelectedNode.Text
                 End If
             End If
 
