@@ -23,12 +23,11 @@ Module helper
 
     Public Function Before(ByVal value As String, ByVal [end] As Integer) As String
 
-        ' An Integer compared with Nothing tests for 0, so an index of 0 yields String.Empty.
-        If ([end] = Nothing) Then
+        If ([end] = 0) Then
             Return String.Empty
         Else
             ' The end is inclusive, so Before("abcdef", 3) reads indexes 0 to 2 and returns "abc".
-            Return helper.Between(value, Nothing, [end] - 1)
+            Return helper.Between(value, 0, [end] - 1)
         End If
 
     End Function
@@ -86,7 +85,7 @@ Module helper
             Return value
         End If
 
-        If (CBool(args.Length)) Then
+        If (args.Length > 0) Then
             Try
                 value = String.Format(format, args)
 

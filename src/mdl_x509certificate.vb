@@ -144,10 +144,7 @@ L0:
     End Function
 
     Public Function GetStartupPath() As String
-        Dim strPFAD As String
-        GetStartupPath = ""
-        strPFAD = UCase(Application.StartupPath)
-        GetStartupPath = strPFAD
+        Return UCase(Application.StartupPath)
     End Function
 
     Public Function TrimValue(ByVal Wert As Long, ByVal WertLen As Long) As String
@@ -162,7 +159,7 @@ L0:
 
         LineInputString = ""
 
-        If (EOF(fn) = False And EOF(fn) = False) Then
+        If (EOF(fn) = False) Then
 
             LineInputString = LineInput(fn).Trim
 
