@@ -45,14 +45,14 @@ Module RSAEncrypt
         Return Convert.ToBase64String(encryptArray)
     End Function
 
-    Public Function decryptString(plainString As String) As String
+    Public Function decryptString(encryptedString As String) As String
         Dim cert As X509Certificate2 = New X509Certificate2("c:\certificate.pfx", "", X509KeyStorageFlags.Exportable)
         ' Get the RSA Crypt Service Provider that holds the private key of the certificate
         Dim RSACrypt As RSACryptoServiceProvider = CType(cert.PrivateKey, RSACryptoServiceProvider)
         ' Decrypt the buffer (using PKCS#1 v1.5 padding).
-        Dim decryptArray As Byte() = Convert.FromBase64String(plainString)
+        Dim decryptArray As Byte() = Convert.FromBase64String(encryptedString)
         ' The padding flag must match encryptString's, or decryption fails.
-        Dim encryptArray As Byte() = RSACrypt.Decrypt(decryptArray, False)
-        Return Encoding.ASCII.GetString(encryptArray)
+        Dim plainArray As Byte() = RSACrypt.Decrypt(decryptArray, False)
+        Return Encoding.ASCII.GetString(plainArray)
     End Function
 End Module
